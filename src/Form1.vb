@@ -119,7 +119,7 @@ L0:
     Private Sub NotifyIcon1_MouseDown(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon1.MouseDown
         NotifyIcon1.ContextMenuStrip = ContextMenuStrip1
         Dim mi = GetType(System.Windows.Forms.NotifyIcon).GetMethod("ShowContextMenu", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-        mi.Invoke(NotifyIcon1, Nothing)
+        If mi IsNot Nothing Then mi.Invoke(NotifyIcon1, Nothing)
     End Sub
 
     Private Sub CollectInformationToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CollectInformationToolStripMenuItem.Click
