@@ -25,9 +25,14 @@ Public Module QuadeNex
 
         'Reads a value as Windows does: names in any case, the value trimmed, the default when the file, section or key is missing.
         Public Function GetString(section As String, key As String, defaultValue As String) As String
-            If Not File.Exists(path) Then Return defaultValue
+            Dim lines As String()
+            Try
+                lines = File.ReadAllLines(path)
+            Catch ex As IOException 'no such file or folder
+                Return defaultValue
+            End Try
             Dim current As String = Nothing
-            For Each rawLine As String In File.ReadAllLines(path)
+            For Each rawLine As String In lines
                 Dim line As String = rawLine.Trim()
                 Dim eq As Integer = line.IndexOf("="c)
                 If line.StartsWith("[") AndAlso line.EndsWith("]") Then
