@@ -170,9 +170,9 @@ L0:
             'No Notice
         Else
             NotifyIcon1.ShowBalloonTip(30000, "Dordano Services", "Latest:" & Now.ToString("HH:mm") & vbCrLf & noticeresult & vbCrLf & vbCrLf & "More info. twitter: @DordanoOps", ToolTipIcon.Info)
-            sr.Close()
-            client.Dispose()
         End If
+        sr.Close()
+        client.Dispose()
     End Sub
 
 
