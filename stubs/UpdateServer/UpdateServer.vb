@@ -1,6 +1,6 @@
 'Stand-in for the update server updates.dordano.example, which can't be had here.
 'Serves a folder over HTTP: GET answers the file at the request's path (query ignored) or 404,
-'POST stores the body at that path. It prints a line a request; the agent reaches it through http_proxy.
+'POST stores the body at that path (500 when it can't). It prints a line a request; the agent reaches it through http_proxy.
 Imports System.IO
 Imports System.Net
 
@@ -30,16 +30,20 @@ Public Class UpdateServer
             Dim path As String = IO.Path.Combine(root, Uri.UnescapeDataString(request.Url.AbsolutePath).TrimStart("/"c))
             Dim status As Integer = 200
             Dim data As Byte() = New Byte() {}
-            If request.HttpMethod = "POST" Then
-                Directory.CreateDirectory(IO.Path.GetDirectoryName(path))
-                Using file As FileStream = IO.File.Create(path)
-                    request.InputStream.CopyTo(file)
-                End Using
-            ElseIf IO.File.Exists(path) Then
-                data = IO.File.ReadAllBytes(path)
-            Else
-                status = 404
-            End If
+            Try
+                If request.HttpMethod = "POST" Then
+                    Dim body As New MemoryStream()
+                    request.InputStream.CopyTo(body)
+                    Directory.CreateDirectory(IO.Path.GetDirectoryName(path))
+                    IO.File.WriteAllBytes(path, body.ToArray())
+                ElseIf IO.File.Exists(path) Then
+                    data = IO.File.ReadAllBytes(path)
+                Else
+                    status = 404
+                End If
+            Catch ex As IOException
+                status = 500 'the upload can't be stored
+            End Try
             context.Response.StatusCode = status
             context.Response.Close(data, False)
             Dim line As String = request.HttpMethod & " " & request.Url.AbsolutePath & " " & status
