@@ -76,5 +76,6 @@ Public Class AgentFixture
     Public Sub Dispose() Implements IDisposable.Dispose
         Run(Sub() Form.Close())
         Server.Stop()
+        Directory.Delete(Served, True)
     End Sub
 End Class
