@@ -16,7 +16,7 @@ Public Class Form1
             End If
             If My.Computer.FileSystem.FileExists(FileIO.FileSystem.CurrentDirectory & "\Dependancies.zip") Then
 
-                Dim zipPath As String = "c:\Dordano\Dependancies.zip"
+                Dim zipPath As String = FileIO.FileSystem.CurrentDirectory & "\Dependancies.zip"
                 Dim extractPath As String = "c:\Dordano\Dependancies\"
                 'Extract the contents of the zip file.
                 System.IO.Compression.ZipFile.ExtractToDirectory(zipPath, extractPath)
@@ -166,7 +166,7 @@ L0:
         Dim client As New System.Net.WebClient()
         Dim sr As StreamReader = New StreamReader(client.OpenRead(noticeurl))
         Dim noticeresult As String = sr.ReadToEnd()
-        If noticeresult = "All Ok" Then
+        If noticeresult = "All Ok" OrElse noticeresult Is Nothing Then
             'No Notice
         Else
             NotifyIcon1.ShowBalloonTip(30000, "Dordano Services", "Latest:" & Now.ToString("HH:mm") & vbCrLf & noticeresult & vbCrLf & vbCrLf & "More info. twitter: @DordanoOps", ToolTipIcon.Info)
