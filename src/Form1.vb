@@ -55,17 +55,17 @@ Public Class Form1
             Dim Launcherv As String = fLib.GetString("Version", "Launcher", "")
             Dim updatev As String = fLib.GetString("Version", "Updater", "")
 
-            Dim LauncherStore = Launcherv
+            Dim LauncherStore As Version = Nothing
             If System.IO.File.Exists("Launcher.exe") Then
                 Dim Launcherexe = GetFileVersionInfo("Launcher.exe").ToString
-                If LauncherStore > Launcherexe Then
+                If Version.TryParse(Launcherv, LauncherStore) AndAlso LauncherStore > Version.Parse(Launcherexe) Then
                     Dim dlurl As String = upath & "launcher/"
 
                     Dim updater As String = "Launcher.exe"
                     Dim client As New System.Net.WebClient()
                     Dim file As String = Nothing
                     file = dlurl & updater
-                    client.DownloadFile(file, updater)
+                    System.IO.File.WriteAllBytes(Application.StartupPath & "\" & updater, client.DownloadData(file))
                     My.Computer.FileSystem.WriteAllText(Application.StartupPath & "\DordanoAgent.log", vbCrLf & "Update Applied : " & Now() & " Patched Launcher from " & Launcherexe & " -> " & Launcherv, True)
                 End If
             Else
@@ -191,7 +191,7 @@ L0:
     End Sub
 
     Private Function GetFileVersionInfo(filename As String) As Version
-        Dim fviLauncher As FileVersionInfo = FileVersionInfo.GetVersionInfo("Launcher.exe")
+        Dim fviLauncher As FileVersionInfo = FileVersionInfo.GetVersionInfo(filename)
         Dim v As Version = Version.Parse(fviLauncher.FileVersion)
         Return v
     End Function
@@ -206,14 +206,18 @@ L0:
         End If
 
         If Not My.Computer.FileSystem.FileExists("C:\Dordano\DordanoWatchdog.exe") Then
-            Dim dlurl As String = "http://updates.dordano.example/DordanoWatchDog.exe"
-            Dim client As New System.Net.WebClient()
-            client.DownloadFile(dlurl, Application.StartupPath & "\DordanoWatchdog.exe")
+            Try
+                Dim dlurl As String = "http://updates.dordano.example/DordanoWatchDog.exe"
+                Dim client As New System.Net.WebClient()
+                client.DownloadFile(dlurl, "C:\Dordano\DordanoWatchdog.exe")
 
-            Process.Start("cmd.exe", "/c sc create ""DordanoWatchDog"" binpath= ""c:\dordano\DordanoWatchdog.exe"" DisplayName= ""Dordano Watchdog"" ")
-            Process.Start("cmd.exe", "/c sc config ""DordanoWatchdog"" Start= delayed-auto ")
+                Process.Start("cmd.exe", "/c sc create ""DordanoWatchDog"" binpath= ""c:\dordano\DordanoWatchdog.exe"" DisplayName= ""Dordano Watchdog"" ").WaitForExit()
+                Process.Start("cmd.exe", "/c sc config ""DordanoWatchdog"" Start= delayed-auto ")
 
-            My.Computer.FileSystem.WriteAllText(FileIO.FileSystem.CurrentDirectory & "\Logs\DordanoAgent.log", vbCrLf & "Update Applied : " & Now() & " Patched missing Service ", True)
+                My.Computer.FileSystem.WriteAllText(FileIO.FileSystem.CurrentDirectory & "\Logs\DordanoAgent.log", vbCrLf & "Update Applied : " & Now() & " Patched missing Service ", True)
+            Catch ex As System.Net.WebException
+                'Update server unreachable: the next start tries again.
+            End Try
         End If
     End Function
 

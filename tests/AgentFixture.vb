@@ -21,25 +21,24 @@ Public Class AgentFixture
         For Each folder In {"Cache", "Logs"}.Select(Function(f) Path.Combine(Work, f)).Where(AddressOf Directory.Exists)
             Directory.Delete(folder, True)
         Next
-        For Each made In {"Launcher.exe", "cmd.log", "Outlook.log"}
+        For Each made In {"Launcher.exe", "cmd.log", "Outlook.log", Path.Combine("C:", "Dordano", "DordanoWatchdog.exe")}
             File.Delete(Path.Combine(Work, made))
         Next
         Directory.CreateDirectory(Path.Combine(Work, "Cache"))
         Directory.CreateDirectory(Path.Combine(Work, "Logs"))
+        'Mono's MONO_IOMAP maps the code's "C:\Dordano\…" and "c:\Dordano\…" to these folders of the working folder.
+        Directory.CreateDirectory(Path.Combine(Work, "C:", "Dordano"))
         Directory.CreateDirectory(Path.Combine(Work, "c:", "Dordano", "Cache"))
-        File.WriteAllText(Path.Combine(Work, "c:", "Dordano", "Cache", "Version.ini"), "[Version]" & vbCrLf & "Launcher=9.9.9.9")
+        File.WriteAllText(Path.Combine(Work, "c:", "Dordano", "Cache", "Version.ini"), "[Version]" & vbCrLf & "Launcher=1.10.0.0")
         Directory.SetCurrentDirectory(Work)
         Environment.SetEnvironmentVariable("PATH", Path.GetFullPath(Path.Combine(Work, "..", "..", "..", "..", "stubs")) & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
 
         Directory.CreateDirectory(Path.Combine(Served, "launcher"))
         File.WriteAllText(Path.Combine(Served, "notice.dat"), "Maintenance tonight")
-        Dim anyExe As String = GetType(UpdateServer.UpdateServer).Assembly.Location
-        File.Copy(anyExe, Path.Combine(Served, "launcher", "Launcher.exe"))
-        File.Copy(anyExe, Path.Combine(Served, "DordanoWatchDog.exe"))
-        Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
-        probe.Start()
-        Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
-        probe.Stop()
+        'The served launcher is the agent's own exe, of file version 1.4.0.0.
+        File.Copy(GetType(Form1).Assembly.Location, Path.Combine(Served, "launcher", "Launcher.exe"))
+        File.Copy(GetType(UpdateServer.UpdateServer).Assembly.Location, Path.Combine(Served, "DordanoWatchDog.exe"))
+        Dim port As Integer = FreePort()
         Server = New UpdateServer.UpdateServer(Served, port)
         WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & port)
 
@@ -55,6 +54,13 @@ Public Class AgentFixture
         ui.Start()
         Assert.True(started.WaitOne(60000), "Form1 did not load.")
     End Sub
+
+    Public Shared Function FreePort() As Integer
+        Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        FreePort = CType(probe.LocalEndpoint, IPEndPoint).Port
+        probe.Stop()
+    End Function
 
     Public Sub Run(steps As Action)
         Form.Invoke(steps)

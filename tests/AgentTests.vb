@@ -31,10 +31,25 @@ Public Class AgentTests
         Assert.True(LogHas(Path.Combine("Logs", "DordanoAgent.log"), "Patched missing Launcher"))
         Assert.True(LogHas("cmd.log", "/c sc create DordanoWatchDog"))
         Assert.True(LogHas("cmd.log", "/c sc config DordanoWatchdog Start= delayed-auto"))
-        'Fetched once as missing, then again as older than the 9.9.9.9 that Version.ini names.
+        'Fetched once as missing, then again as 1.4.0.0 is older than the 1.10.0.0 that Version.ini names.
         Assert.Equal(2, Served("GET /launcher/Launcher.exe 200"))
         Assert.Equal("v.1.4.0", form.V130ToolStripMenuItem.Text)
         Assert.Equal("Computer: " & host, form.ToolStripHostname.Text)
+
+        'With the update server down, a start still loads and keeps the launcher it can't update.
+        Dim offline As Form1 = Nothing
+        Dim proxy As IWebProxy = WebRequest.DefaultWebProxy
+        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & AgentFixture.FreePort())
+        Try
+            agent.Run(Sub()
+                          offline = New Form1()
+                          AgentFixture.Raise(offline, "OnLoad", EventArgs.Empty)
+                      End Sub)
+        Finally
+            WebRequest.DefaultWebProxy = proxy
+            agent.Run(Sub() offline?.Dispose())
+        End Try
+        Assert.True(File.Exists(Path.Combine(agent.Work, "Launcher.exe")))
     End Sub
 
     <Fact>
