@@ -38,7 +38,7 @@ Partial Class Form1
         Me.ServiceStatusToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.RemoteInformationToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator()
-        Me.V130ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.VersionToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripHostname = New System.Windows.Forms.ToolStripMenuItem()
         Me.WebBrowser1 = New System.Windows.Forms.WebBrowser()
         Me.sc = New System.ServiceProcess.ServiceController()
@@ -59,7 +59,7 @@ Partial Class Form1
         '
         'ContextMenuStrip1
         '
-        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem2, Me.ToolStripGetRemoteAssistance, Me.GetHelpToolStripMenuItem, Me.ToolStripSeparator1, Me.CollectInformationToolStripMenuItem, Me.DordanoWebsiteToolStripMenuItem, Me.DordanoHelpdeskToolStripMenuItem, Me.ServiceStatusToolStripMenuItem, Me.RemoteInformationToolStripMenuItem, Me.ToolStripSeparator2, Me.V130ToolStripMenuItem, Me.ToolStripHostname})
+        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem2, Me.ToolStripGetRemoteAssistance, Me.GetHelpToolStripMenuItem, Me.ToolStripSeparator1, Me.CollectInformationToolStripMenuItem, Me.DordanoWebsiteToolStripMenuItem, Me.DordanoHelpdeskToolStripMenuItem, Me.ServiceStatusToolStripMenuItem, Me.RemoteInformationToolStripMenuItem, Me.ToolStripSeparator2, Me.VersionToolStripMenuItem, Me.ToolStripHostname})
         Me.ContextMenuStrip1.Name = "ContextMenuStrip1"
         Me.ContextMenuStrip1.Size = New System.Drawing.Size(186, 236)
         '
@@ -145,13 +145,13 @@ Partial Class Form1
         Me.ToolStripSeparator2.Name = "ToolStripSeparator2"
         Me.ToolStripSeparator2.Size = New System.Drawing.Size(182, 6)
         '
-        'V130ToolStripMenuItem
+        'VersionToolStripMenuItem
         '
-        Me.V130ToolStripMenuItem.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.V130ToolStripMenuItem.ForeColor = System.Drawing.Color.Gray
-        Me.V130ToolStripMenuItem.Name = "V130ToolStripMenuItem"
-        Me.V130ToolStripMenuItem.Size = New System.Drawing.Size(185, 22)
-        Me.V130ToolStripMenuItem.Text = "v.1.4.0"
+        Me.VersionToolStripMenuItem.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.VersionToolStripMenuItem.ForeColor = System.Drawing.Color.Gray
+        Me.VersionToolStripMenuItem.Name = "VersionToolStripMenuItem"
+        Me.VersionToolStripMenuItem.Size = New System.Drawing.Size(185, 22)
+        Me.VersionToolStripMenuItem.Text = "v.1.4.0"
         '
         'ToolStripHostname
         '
@@ -207,7 +207,7 @@ Partial Class Form1
     Friend WithEvents sc As System.ServiceProcess.ServiceController
     Friend WithEvents ServiceStatusToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents LiveServiceTimer As System.Windows.Forms.Timer
-    Friend WithEvents V130ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VersionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents RegisterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ViewHelpdeskToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

@@ -40,7 +40,7 @@ Public Class Form1
             RTL.TextAlign = ContentAlignment.MiddleRight
 
             LiveServiceTimer_Tick(Nothing, Nothing)
-            V130ToolStripMenuItem.Text = "v." & Application.ProductVersion.ToString
+            VersionToolStripMenuItem.Text = "v." & Application.ProductVersion.ToString
 
             Dim upath As String = "http://updates.dordano.example/"
             If Not System.IO.File.Exists("Launcher.exe") Then
@@ -176,7 +176,7 @@ L0:
     End Sub
 
 
-    Private Sub V130ToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles V130ToolStripMenuItem.Click
+    Private Sub VersionToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles VersionToolStripMenuItem.Click
         Form2.Show()
     End Sub
 

@@ -33,7 +33,7 @@ Public Class AgentTests
         Assert.True(LogHas("cmd.log", "/c sc config DordanoWatchdog Start= delayed-auto"))
         'Fetched once as missing, then again as 1.4.0.0 is older than the 1.10.0.0 that Version.ini names.
         Assert.Equal(2, Served("GET /launcher/Launcher.exe 200"))
-        Assert.Equal("v.1.4.0", form.V130ToolStripMenuItem.Text)
+        Assert.Equal("v.1.4.0", form.VersionToolStripMenuItem.Text)
         Assert.Equal("Computer: " & host, form.ToolStripHostname.Text)
 
         'With the update server down, a start still loads and keeps the launcher it can't update.
@@ -135,7 +135,7 @@ Public Class AgentTests
     <Fact>
     Public Sub VersionItemShowsTheVersion()
         agent.Run(Sub()
-                      form.V130ToolStripMenuItem.PerformClick()
+                      form.VersionToolStripMenuItem.PerformClick()
                       Assert.Equal("Version 1.4.0", Global.Agent.My.MyProject.Forms.Form2.LabelVersion.Text)
                   End Sub)
     End Sub
