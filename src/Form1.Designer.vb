@@ -26,7 +26,7 @@ Partial Class Form1
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Form1))
         Me.NotifyIcon1 = New System.Windows.Forms.NotifyIcon(Me.components)
         Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
-        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.RaiseSupportTicketToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.GetHelpToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripTextBox2 = New System.Windows.Forms.ToolStripTextBox()
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
@@ -59,16 +59,16 @@ Partial Class Form1
         '
         'ContextMenuStrip1
         '
-        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem2, Me.ToolStripGetRemoteAssistance, Me.GetHelpToolStripMenuItem, Me.ToolStripSeparator1, Me.CollectInformationToolStripMenuItem, Me.DordanoWebsiteToolStripMenuItem, Me.DordanoHelpdeskToolStripMenuItem, Me.ServiceStatusToolStripMenuItem, Me.RemoteInformationToolStripMenuItem, Me.ToolStripSeparator2, Me.VersionToolStripMenuItem, Me.ToolStripHostname})
+        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RaiseSupportTicketToolStripMenuItem, Me.ToolStripGetRemoteAssistance, Me.GetHelpToolStripMenuItem, Me.ToolStripSeparator1, Me.CollectInformationToolStripMenuItem, Me.DordanoWebsiteToolStripMenuItem, Me.DordanoHelpdeskToolStripMenuItem, Me.ServiceStatusToolStripMenuItem, Me.RemoteInformationToolStripMenuItem, Me.ToolStripSeparator2, Me.VersionToolStripMenuItem, Me.ToolStripHostname})
         Me.ContextMenuStrip1.Name = "ContextMenuStrip1"
         Me.ContextMenuStrip1.Size = New System.Drawing.Size(186, 236)
         '
-        'ToolStripMenuItem2
+        'RaiseSupportTicketToolStripMenuItem
         '
-        Me.ToolStripMenuItem2.Image = Global.Agent.My.Resources.Resources.email
-        Me.ToolStripMenuItem2.Name = "ToolStripMenuItem2"
-        Me.ToolStripMenuItem2.Size = New System.Drawing.Size(185, 22)
-        Me.ToolStripMenuItem2.Text = "Raise Support Ticket"
+        Me.RaiseSupportTicketToolStripMenuItem.Image = Global.Agent.My.Resources.Resources.email
+        Me.RaiseSupportTicketToolStripMenuItem.Name = "RaiseSupportTicketToolStripMenuItem"
+        Me.RaiseSupportTicketToolStripMenuItem.Size = New System.Drawing.Size(185, 22)
+        Me.RaiseSupportTicketToolStripMenuItem.Text = "Raise Support Ticket"
         '
         'GetHelpToolStripMenuItem
         '
@@ -197,7 +197,7 @@ Partial Class Form1
     Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents GetHelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents DordanoWebsiteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RaiseSupportTicketToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents RemoteInformationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents CollectInformationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

@@ -104,7 +104,7 @@ Public Class Form1
     End Sub
 
 
-    Private Sub ToolStripMenuItem2_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem2.Click
+    Private Sub RaiseSupportTicketToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles RaiseSupportTicketToolStripMenuItem.Click
         On Error GoTo L0
         Process.Start("Outlook.exe", "/c ipm.note /m customersupport@dordano.example")
         Exit Sub

@@ -59,7 +59,7 @@ Public Class AgentTests
 
     <Fact>
     Public Sub RaiseSupportTicketStartsTheMailClient()
-        agent.Run(Sub() form.ToolStripMenuItem2.PerformClick())
+        agent.Run(Sub() form.RaiseSupportTicketToolStripMenuItem.PerformClick())
         Assert.True(LogHas("Outlook.log", "/c ipm.note /m customersupport@dordano.example"))
     End Sub
 
