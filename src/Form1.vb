@@ -35,12 +35,8 @@ Public Class Form1
         FirstRun()
 
         Try
-            Dim RTL As New ToolStripMenuItem("hello")
-            RTL.RightToLeft = RightToLeft.Yes
-            RTL.TextAlign = ContentAlignment.MiddleRight
-
             LiveServiceTimer_Tick(Nothing, Nothing)
-            VersionToolStripMenuItem.Text = "v." & Application.ProductVersion.ToString
+            VersionToolStripMenuItem.Text = "v." & Application.ProductVersion
 
             Dim upath As String = "http://updates.dordano.example/"
             If Not System.IO.File.Exists("Launcher.exe") Then
@@ -63,28 +59,24 @@ Public Class Form1
 
                     Dim updater As String = "Launcher.exe"
                     Dim client As New System.Net.WebClient()
-                    Dim file As String = Nothing
-                    file = dlurl & updater
+                    Dim file As String = dlurl & updater
                     System.IO.File.WriteAllBytes(Application.StartupPath & "\" & updater, client.DownloadData(file))
                     My.Computer.FileSystem.WriteAllText(Application.StartupPath & "\DordanoAgent.log", vbCrLf & "Update Applied : " & Now() & " Patched Launcher from " & Launcherexe & " -> " & Launcherv, True)
                 End If
             Else
                 Dim updater As String = "Launcher.exe"
                 Dim client As New System.Net.WebClient()
-                Dim file As String = Nothing
-                file = upath & "launcher/" & updater
+                Dim file As String = upath & "launcher/" & updater
                 client.DownloadFile(file, Application.StartupPath & "\" & updater)
                 My.Computer.FileSystem.WriteAllText(Application.StartupPath & "\Logs\DordanoAgent.log", vbCrLf & "Update Applied : " & Now() & " Patched missing Launcher ", True)
             End If
 
-            Dim hostname As String = System.Environment.MachineName
-            hostname = System.Net.Dns.GetHostName
+            Dim hostname As String = System.Net.Dns.GetHostName
             ToolStripHostname.Text = "Computer: " & hostname
             ToolStripHostname.Enabled = False
 
         Catch ex As Exception
-            Dim st As New StackTrace(True)
-            st = New StackTrace(ex, True)
+            Dim st As New StackTrace(ex, True)
 
             If Not My.Computer.FileSystem.DirectoryExists("C:\Dordano\Logs") Then
                 MkDir("C:\Dordano\Logs")
@@ -96,8 +88,7 @@ Public Class Form1
     End Sub
 
     Private Sub DordanoWebsiteToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles DordanoWebsiteToolStripMenuItem.Click
-        Dim website As New String("http://www.dordano.example")
-        Process.Start(website)
+        Process.Start("http://www.dordano.example")
     End Sub
 
     Private Sub GetHelpToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles GetHelpToolStripMenuItem.Click
@@ -181,19 +172,16 @@ L0:
     End Sub
 
     Private Sub ViewHelpdeskToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ViewHelpdeskToolStripMenuItem.Click
-        Dim website As New String("http://helpdesk.dordano.example/")
-        Process.Start(website)
+        Process.Start("http://helpdesk.dordano.example/")
     End Sub
 
     Private Sub RegisterToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles RegisterToolStripMenuItem.Click
-        Dim website As New String("http://helpdesk.dordano.example/")
-        Process.Start(website)
+        Process.Start("http://helpdesk.dordano.example/")
     End Sub
 
     Private Function GetFileVersionInfo(filename As String) As Version
         Dim fviLauncher As FileVersionInfo = FileVersionInfo.GetVersionInfo(filename)
-        Dim v As Version = Version.Parse(fviLauncher.FileVersion)
-        Return v
+        Return Version.Parse(fviLauncher.FileVersion)
     End Function
 
 
@@ -237,7 +225,6 @@ L0:
     End Function
 
     Private Sub ToolStripGetRemoteAssistance_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripGetRemoteAssistance.Click
-        Dim website As New String("http://help.dordano.example/")
-        Process.Start(website)
+        Process.Start("http://help.dordano.example/")
     End Sub
 End Class
